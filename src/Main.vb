@@ -28,6 +28,11 @@ Public Class Main
                 End If
             End If
 
+            ' Restore the last output path
+            If My.Settings.OutputFile.Length > 0 Then
+                txtOutputFile.Text = My.Settings.OutputFile
+            End If
+
             ' m_hashPasswords is created only here, after both list loads and the script load.
             ' CheckPassword, btnTest_Click and RunSQL all use it.
             m_hashPasswords = New Hashtable()
@@ -194,7 +199,8 @@ Public Class Main
     End Function
 
     Private Sub cboConnections_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboConnections.MouseHover
-
+        ' The list is narrower than a connection line, so the tooltip shows it in full.
+        ToolTip1.SetToolTip(cboConnections, cboConnections.Text)
     End Sub
 
     Private Sub cboConnections_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboConnections.SelectedIndexChanged
@@ -290,7 +296,7 @@ Public Class Main
             ' Load templates from file
             Dim strTemplateFilePath As String = IO.Path.Combine(Helpers.AppDir(), "templates.txt")
             If IO.File.Exists(strTemplateFilePath) = False Then
-                MessageBox.Show("Template file (template.txt) does not exist in the application directory", "No Template File", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show("Template file (templates.txt) does not exist in the application directory", "No Template File", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
             End If
 

@@ -1,0 +1,10 @@
+Module Helpers
+
+    ''' <summary>
+    ''' The folder that holds Frog.exe, where connections.txt and templates.txt are read.
+    ''' </summary>
+    Public Function AppDir() As String
+        Return IO.Path.GetDirectoryName(GetType(Helpers).Assembly.Location)
+    End Function
+
+End Module
