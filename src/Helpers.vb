@@ -4,7 +4,7 @@ Module Helpers
     ''' The folder that holds Frog.exe, where connections.txt and templates.txt are read.
     ''' </summary>
     Public Function AppDir() As String
-        Return IO.Path.GetDirectoryName(GetType(Helpers).Assembly.Location)
+        Return AppDomain.CurrentDomain.BaseDirectory
     End Function
 
 End Module

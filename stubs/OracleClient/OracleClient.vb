@@ -2,7 +2,6 @@
 ' System.Data.OracleClient types that Frog calls, with only the members it calls. Each
 ' statement goes to the SQLite file named by the connection's Data Source; no user or
 ' password is checked.
-Imports Mono.Data.Sqlite
 
 Namespace System.Data.OracleClient
 

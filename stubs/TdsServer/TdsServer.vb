@@ -2,12 +2,6 @@
 ' answers what System.Data.SqlClient sends for Open, Close, ExecuteReader and ExecuteNonQuery,
 ' and hands each SQL batch to a SQLite file. It offers no encryption and checks no user or
 ' password. Start: mono TdsServer.exe <port> <SQLite file>
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text
-Imports System.Threading
-Imports Mono.Data.Sqlite
 
 Module TdsServer
     Const PACKET_SIZE As Integer = 4096
