@@ -20,7 +20,7 @@ Module Driver
     End Sub
 
     Public Function AppFile(ByVal strName As String) As String
-        Return IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, strName)
+        Return IO.Path.Combine(Frog.Helpers.AppDir(), strName)
     End Function
 
     Public Sub WriteLists(ByVal strConnections As String, ByVal strTemplates As String)

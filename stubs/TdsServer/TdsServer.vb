@@ -8,6 +8,7 @@ Module TdsServer
     Const DONE_MORE As Integer = &H1
     Const DONE_ERROR As Integer = &H2
     Const DONE_COUNT As Integer = &H10
+    Const SERVER_NAME As String = "TdsServer"
     Dim m_strDatabase As String
 
     Sub Main(ByVal args() As String)
@@ -38,11 +39,10 @@ Module TdsServer
                                             15, 0, 0, 0, 0, 0, 2, 0, 0})
                     ElseIf intType = &H10 Then
                         ' LOGIN7: LOGINACK for TDS 7.4, whoever logs in
-                        Dim strName As String = "TdsServer"
                         w.Write(CByte(&HAD))
-                        w.Write(CUShort(10 + 2 * strName.Length))
-                        w.Write(New Byte() {1, &H74, 0, 0, 4, strName.Length})
-                        w.Write(strName.ToCharArray())
+                        w.Write(CUShort(10 + 2 * SERVER_NAME.Length))
+                        w.Write(New Byte() {1, &H74, 0, 0, 4, SERVER_NAME.Length})
+                        w.Write(SERVER_NAME.ToCharArray())
                         w.Write(New Byte() {15, 0, 0, 0})
                         WriteDone(w, 0, 0)
                     ElseIf intType = &H1 Then
@@ -95,13 +95,12 @@ Module TdsServer
                 WriteDone(w, If(reader.RecordsAffected >= 0, DONE_COUNT, 0), Math.Max(reader.RecordsAffected, 0))
             End Using
         Catch ex As SqliteException
-            Dim strServer As String = "TdsServer"
             w.Write(CByte(&HAA))
-            w.Write(CUShort(14 + 2 * (ex.Message.Length + strServer.Length)))
+            w.Write(CUShort(14 + 2 * (ex.Message.Length + SERVER_NAME.Length)))
             w.Write(50000)
             w.Write(New Byte() {1, 16})
             WriteText(w, ex.Message, 2)
-            WriteText(w, strServer, 1)
+            WriteText(w, SERVER_NAME, 1)
             WriteText(w, "", 1)
             w.Write(1)
             WriteDone(w, DONE_ERROR, 0)
