@@ -6,6 +6,10 @@ Public Class Main
 
     Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
+            ' m_hashPasswords is created first, so a load below that throws leaves it in place for
+            ' CheckPassword, btnTest_Click and RunSQL, which all use it.
+            m_hashPasswords = New Hashtable()
+
             ' Load connections and select the last selected
             If (LoadConnections() = False) Then
                 ' Close does not stop this handler, so the later steps still run after a failed
@@ -32,10 +36,6 @@ Public Class Main
             If My.Settings.OutputFile.Length > 0 Then
                 txtOutputFile.Text = My.Settings.OutputFile
             End If
-
-            ' m_hashPasswords is created only here, after both list loads and the script load.
-            ' CheckPassword, btnTest_Click and RunSQL all use it.
-            m_hashPasswords = New Hashtable()
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
         End Try
@@ -417,13 +417,14 @@ Public Class Main
     End Sub
 
     Private Sub ExecuteSQL(ByVal strThisSQL As String, ByVal connSQLServer As SqlConnection, ByVal connOracle As OracleConnection)
+        ' cmd is late-bound as Object so one code path serves both providers.
+        Dim cmd As Object = Nothing
+        Dim objOutput As Object = Nothing
         Try
             If strThisSQL.Length = 0 Then
                 Exit Sub
             End If
 
-            ' cmd is late-bound as Object so one code path serves both providers.
-            Dim cmd As Object = Nothing
             If connSQLServer IsNot Nothing Then
                 cmd = New SqlCommand(strThisSQL, connSQLServer)
             ElseIf connOracle IsNot Nothing Then
@@ -435,7 +436,6 @@ Public Class Main
             ' goes to ExecuteNonQuery and shows no rows.
             If strThisSQL.ToUpper.StartsWith("SELECT ") Then
                 ' Get all the records
-                Dim objOutput As Object = Nothing
                 If connSQLServer IsNot Nothing Then
                     objOutput = CType(cmd.ExecuteReader(), SqlDataReader)
                 ElseIf connOracle IsNot Nothing Then
@@ -451,7 +451,7 @@ Public Class Main
                     strHeader = strHeader + objOutput.GetName(i) + ","
                 Next i
                 ' Display the comma delimited data
-                strHeader = strHeader.TrimEnd(",")
+                If strHeader.EndsWith(",") Then strHeader = strHeader.Remove(strHeader.Length - 1)
                 Output(strHeader)
 
                 Dim intCount As Integer
@@ -472,23 +472,23 @@ Public Class Main
                     Next i
 
                     ' Display the comma delimited data
-                    strOutput = strOutput.TrimEnd(",")
-                    ' TrimEnd removes every trailing comma, so empty trailing values vanish: A
-                    ' followed by two empty values gives "A,," and then "A".
+                    ' Only the last separator goes, so empty trailing values keep their fields: A
+                    ' followed by two empty values gives "A,,".
+                    If strOutput.EndsWith(",") Then strOutput = strOutput.Remove(strOutput.Length - 1)
                     Output(strOutput)
 
                     intCount = intCount + 1
                 End While
-
-                objOutput.Close()
             Else
                 ' Not select statement, simply execute
                 cmd.ExecuteNonQuery()
             End If
-
-            cmd.Dispose()
         Catch ex As Exception
             Output(ex.Message)
+        Finally
+            ' The reader and command are released even when reading a row throws.
+            If objOutput IsNot Nothing Then objOutput.Close()
+            If cmd IsNot Nothing Then cmd.Dispose()
         End Try
     End Sub
 

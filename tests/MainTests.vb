@@ -22,6 +22,21 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Public Sub StartWithAnUnreadableScriptStillConnects()
+        Dim strDatabase As String = IO.Path.GetTempFileName()
+        WriteLists("ORACLE|Data Source=" & strDatabase, "COMMIT;")
+        Dim strScript As String = IO.Path.GetTempFileName()
+        Frog.My.MySettings.Default.SQLFile = strScript
+        ' Held open with no sharing, so loading it at start throws.
+        Using lock As New IO.FileStream(strScript, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
+            WithMain(Sub(main)
+                         main.btnTest.PerformClick()
+                         Assert.Equal("Connection succeeded", Boxes.Last())
+                     End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StartWarnsOfMissingListFiles()
         IO.File.Delete(AppFile("connections.txt"))
         IO.File.Delete(AppFile("templates.txt"))
