@@ -243,7 +243,6 @@ Public Class Main
                 Else
                     ' apply template to each line
                     Dim strProcessLine As String
-                    Dim strTemp As String
                     Dim arrLines() As String
                     Dim strLine As String
 
@@ -254,8 +253,7 @@ Public Class Main
                     ' b;" on two lines.
                     arrLines = strSelected.Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                     For Each strLine In arrLines
-                        strTemp = strLine
-                        strLine = strTemplate.Replace("^", strTemp)
+                        strLine = strTemplate.Replace("^", strLine)
                         If strProcessLine.Length = 0 Then
                             strProcessLine = strLine
                         Else
