@@ -640,11 +640,9 @@ Public Class Main
 
             ' Converts a function to SQL server equivalent
             Dim hsFuncChanges As New Hashtable()
-            Dim continue_find As Boolean
-            continue_find = True
             Dim looper_start As Integer
             looper_start = 1
-            While (continue_find)
+            While True
                 ' Find the start of the function
                 Dim func_start As Integer
                 ' looper_start moves to the end marker after each pass, so the same call is not
