@@ -673,13 +673,13 @@ Public Class Main
                     ' Construct the SQL server code
                     If strStartFunc = "TO_CHAR(" Or strStartFunc = "TO_DATE(" Then
                         ' Get the column name
+                        ' Both "TO_CHAR(" and "TO_DATE(" are 8 characters long, so the field is
+                        ' the text between '(' and the first comma.
                         strField = strOldFunc.Substring(8, strOldFunc.IndexOf(",") - 8)
 
                         ' Perform toCHAR conversions
                         If strOldFunc.Contains("'YYYY'") Then
-                            ' Both "TO_CHAR(" and "TO_DATE(" are 8 characters long, so the field
-                            ' is the text between '(' and the first comma. TO_CHAR(D,'YYYY')
-                            ' becomes datepart(year,D).
+                            ' TO_CHAR(D,'YYYY') becomes datepart(year,D).
                             strNewFunc = "datepart(year," + strField + ")"
                         ElseIf strOldFunc.Contains("'MONTH'") Then
                             strNewFunc = "datename(month," + strField + ")"
