@@ -1,5 +1,5 @@
 ''' <summary>
-''' The jobs of the Main window that need no database.
+''' What the Main window does without a database.
 ''' </summary>
 Public Class MainTests
 
